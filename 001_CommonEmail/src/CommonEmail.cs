@@ -5,7 +5,7 @@ namespace CommonEmail
 {
     public class CommonEmail
     {
-        private const string BaseUrl = "https://settings.example/commonemail/commonemail/";
+        public static string BaseUrl = "https://settings.example/commonemail/commonemail/";
 
         private static readonly HttpClient _client = new HttpClient();
 

@@ -2,8 +2,9 @@ Imports System.Net
 Imports System.IO
 ''' <summary>
 ''' Shared helpers for the module-management web service at modApiAddress, exchanging JSON through
-''' JavaScriptSerializer. Every call is synchronous and catches all exceptions: the functions then
-''' return Nothing and the subs just end, so callers get no error detail.
+''' JavaScriptSerializer. Every call is synchronous. The functions catch all exceptions and then
+''' return Nothing, UpdateMods leaves IsDirty set, and the two deletes throw the error on to the
+''' caller.
 ''' </summary>
 Public Class MdModUtilities
 
@@ -129,8 +130,8 @@ Public Class MdModUtilities
         End Try
     End Function
     ''' <summary>
-    ''' Failure cannot be seen by the caller: errors end in the empty Catch. A retailer of Nothing
-    ''' throws inside the Try, so no request is sent.
+    ''' A failure is thrown on to the caller, so a retailer that was not deleted is not taken for
+    ''' deleted. A retailer of Nothing throws inside the Try, so no request is sent.
     ''' </summary>
     Public Shared Sub deleteRetailerFromDatabase(ByVal retailer As ModManagement.Retailer)
         Dim request As HttpWebRequest = Nothing
@@ -157,7 +158,7 @@ Public Class MdModUtilities
             responseFromServer = reader.ReadToEnd()
 
         Catch ex As Exception
-
+            Throw
         Finally
             If response IsNot Nothing Then
 
@@ -249,7 +250,7 @@ Public Class MdModUtilities
             responseFromServer = reader.ReadToEnd()
 
         Catch ex As Exception
-
+            Throw
         Finally
             If response IsNot Nothing Then
 
@@ -394,6 +395,7 @@ Public Class MdModUtilities
             ' record still counts as unsaved and can be sent again.
             [mod].IsDirty = False
         Catch ex As Exception
+        Finally
             If response IsNot Nothing Then
 
                 response.Close()

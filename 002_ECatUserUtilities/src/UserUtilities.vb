@@ -32,13 +32,12 @@ Public Class UserUtilities
 	''' else, including an empty string, falls to Case Else.
 	''' </summary>
 	Public Shared Sub SetFolderAndDistributor(_distributorCatalogName As String)
-		' Only these three fields are reset before the lookup. Every other shared field that a
-		' case does not assign keeps whatever an earlier call set. That includes AgilityBranch,
-		' WebURLSupport, SupportPhoneNumber, UseRetailerDealerCode and RequireStrongPassword, so
-		' switching from one distributor to another can carry flags across.
+		' Every flag that a case may set starts from its default, so switching from one
+		' distributor to another carries no flags across.
 		IsAgilityOrWebOrderAccount = False
 		DatabaseTableSuffix = String.Empty
 		AgilityMultiBranch = False
+		ResetDistributorFlags()
 
 
 		' Stored as given, even when no case below matches.
@@ -413,8 +412,8 @@ Public Class UserUtilities
 				DistId = 18
 				DatabaseTableSuffix = "_woolf1"
 				IsAgilityOrWebOrderAccount = True
-			' Unknown names clear the folders and name, leave DistId at 0 and the suffix empty,
-			' and leave the flags as they were.
+			' Unknown names clear the folders and name, leave DistId at 0, the suffix empty and
+			' the flags at their defaults.
 			Case Else
 				StartFolder = String.Empty
 				DistributorName = String.Empty
@@ -430,14 +429,14 @@ Public Class UserUtilities
 	''' SetFolderAndDistributor, so a distributor added to one is not found through the other.
 	''' </summary>
 	Public Shared Sub GetFolderAndDistributor(_DatabaseTableSuffix As String)
-		' This is the same partial reset as in SetFolderAndDistributor: only these fields start
-		' clean, and the remaining flags keep their previous values.
+		' This is the same reset as in SetFolderAndDistributor: every flag starts from its default.
 		IsAgilityOrWebOrderAccount = False
 		DistributorCatalogName = String.Empty
 		' The input suffix is stored before matching, so it stays set even when no case matches.
 		' Case Else clears the name fields and DistId but not this one.
 		DatabaseTableSuffix = _DatabaseTableSuffix
 		AgilityMultiBranch = False
+		ResetDistributorFlags()
 
 		' The leading underscore is part of each suffix, so "badger" without it falls to Case
 		' Else.
@@ -790,6 +789,20 @@ Public Class UserUtilities
 		End Select
 	End Sub
 
+	''' <summary>
+	''' Puts the flags that only some distributors set back to their defaults before a lookup.
+	''' </summary>
+	Private Shared Sub ResetDistributorFlags()
+		AgilityBranch = String.Empty
+		WebURLSupport = False
+		SupportPhoneNumber = "555-555-0100"
+		UserManagementV2 = False
+		RequireStrongPassword = False
+		CanRequirePasswordUpdate = False
+		UseRetailerDealerCode = False
+		HasGuestAccount = False
+	End Sub
+
 	Enum PasswordRating
 		''' <summary>
 		''' Must stay the first member. Its value is 0, and GetSecurePassword tests the rating
@@ -824,7 +837,7 @@ Public Class UserUtilities
 		End If
 
 		'Check for special character
-		If Not Text.RegularExpressions.Regex.IsMatch(password, "[!,@,#,$,%,^,&,*,?,_,~,-,£,(,)]") Then
+		If Not Text.RegularExpressions.Regex.IsMatch(password, "[!,@,#,$,%,^,&,*,?,_,~,\-,£,(,)]") Then
 			Return PasswordRating.RequiresSpecialCharacter
 		End If
 

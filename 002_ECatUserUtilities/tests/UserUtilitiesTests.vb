@@ -19,6 +19,18 @@ Public Class UserUtilitiesTests
         Assert.Equal(distId, UserUtilities.DistId)
     End Sub
 
+    <Fact>
+    Public Sub ALookupCarriesNoFlagsOverFromTheDistributorBefore()
+        UserUtilities.SetFolderAndDistributor("Mid-Am E-Catalog")
+        UserUtilities.SetFolderAndDistributor("Bayer Built E-Catalog")
+        Assert.False(UserUtilities.HasGuestAccount)
+        Assert.Equal("800-555-0101", UserUtilities.SupportPhoneNumber)
+        UserUtilities.GetFolderAndDistributor("_bayer")
+        UserUtilities.GetFolderAndDistributor("_badger")
+        Assert.False(UserUtilities.RequireStrongPassword)
+        Assert.Equal("555-555-0100", UserUtilities.SupportPhoneNumber)
+    End Sub
+
     <Theory>
     <InlineData("_demo", "Millwork Distributor E-Catalog", "c:\mdApps\demo", "Millwork Distributor", 4)>
     <InlineData("_nosuch", "", "", "", 0)>

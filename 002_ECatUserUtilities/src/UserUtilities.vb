@@ -804,10 +804,6 @@ Public Class UserUtilities
 	End Sub
 
 	Enum PasswordRating
-		''' <summary>
-		''' Must stay the first member. Its value is 0, and GetSecurePassword tests the rating
-		''' against the number 0 rather than against this name.
-		''' </summary>
 		OK
 		TooShort
 		RequiresCap
@@ -852,11 +848,10 @@ Public Class UserUtilities
 	''' </summary>
 	Public Shared Function GetSecurePassword(length As Integer, numberOrAlphanumbericChars As Integer)
 		Dim result As String = Web.Security.Membership.GeneratePassword(length, numberOrAlphanumbericChars)
-		' PasswordRating.OK is the first enum member, so comparing with 0 means "retry until every
-		' rule passes". Each attempt is a fresh random password and there is no attempt limit. A
-		' length below 8 always rates TooShort, so the loop never ends; callers must pass at least
-		' 8.
-		While IsPasswordComplex(result) <> 0
+		' Retries until every rule passes. Each attempt is a fresh random password and there is no
+		' attempt limit. A length below 8 always rates TooShort, so the loop never ends; callers
+		' must pass at least 8.
+		While IsPasswordComplex(result) <> PasswordRating.OK
 			result = Web.Security.Membership.GeneratePassword(length, numberOrAlphanumbericChars)
 		End While
 		Return result

@@ -846,13 +846,13 @@ Public Class UserUtilities
 	''' Membership.GeneratePassword, which throws ArgumentException when length is outside 1 to 128
 	''' or when the second argument is negative or larger than length.
 	''' </summary>
-	Public Shared Function GetSecurePassword(length As Integer, numberOrAlphanumbericChars As Integer)
-		Dim result As String = Web.Security.Membership.GeneratePassword(length, numberOrAlphanumbericChars)
+	Public Shared Function GetSecurePassword(length As Integer, numberOfNonAlphanumericCharacters As Integer)
+		Dim result As String = Web.Security.Membership.GeneratePassword(length, numberOfNonAlphanumericCharacters)
 		' Retries until every rule passes. Each attempt is a fresh random password and there is no
 		' attempt limit. A length below 8 always rates TooShort, so the loop never ends; callers
 		' must pass at least 8.
 		While IsPasswordComplex(result) <> PasswordRating.OK
-			result = Web.Security.Membership.GeneratePassword(length, numberOrAlphanumbericChars)
+			result = Web.Security.Membership.GeneratePassword(length, numberOfNonAlphanumericCharacters)
 		End While
 		Return result
 	End Function

@@ -390,7 +390,6 @@ Public Class MdModUtilities
             dataStream = response.GetResponseStream()
             reader = New StreamReader(dataStream)
             responseFromServer = reader.ReadToEnd()
-            Dim js = New System.Web.Script.Serialization.JavaScriptSerializer()
             ' Reached only after GetResponse succeeds. On any failure IsDirty stays True, so the
             ' record still counts as unsaved and can be sent again.
             [mod].IsDirty = False

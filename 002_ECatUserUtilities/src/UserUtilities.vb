@@ -18,7 +18,8 @@ Public Class UserUtilities
 	Public Shared UserManagementV2 As Boolean = False
 	Public Shared CanRequirePasswordUpdate = False 'Can see & enable force change password box in user management
 	Public Shared DistId As Integer
-	Public Shared SupportPhoneNumber As String = "555-555-0100"
+	Private Const DefaultSupportPhoneNumber As String = "555-555-0100"
+	Public Shared SupportPhoneNumber As String = DefaultSupportPhoneNumber
 	Public Shared RequireStrongPassword As Boolean = False
 	Public Shared DistributorCatalogName As String = String.Empty
 	Public Shared DisableAutoQuoteVisibility As Boolean = False
@@ -795,7 +796,7 @@ Public Class UserUtilities
 	Private Shared Sub ResetDistributorFlags()
 		AgilityBranch = String.Empty
 		WebURLSupport = False
-		SupportPhoneNumber = "555-555-0100"
+		SupportPhoneNumber = DefaultSupportPhoneNumber
 		UserManagementV2 = False
 		RequireStrongPassword = False
 		CanRequirePasswordUpdate = False
